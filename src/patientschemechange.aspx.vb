@@ -147,8 +147,8 @@ Public Class PatientSchemeChange
                     End If
                 Else
                     Dim _currentDate As DateTime = DateTime.Now.Date
-                    _returnData.Add("ValidFrom", _currentDate.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture))
-                    _returnData.Add("ValidTo", _currentDate.AddYears(1).ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture))
+                    _returnData.Add("ValidFrom", _currentDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture))
+                    _returnData.Add("ValidTo", _currentDate.AddYears(1).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture))
                 End If
                 Return _returnData
             Else

@@ -8,6 +8,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class op_patientschemechange_aspx
         Inherits Global.PatientSchemeChange
+        Implements Global.System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' Shared fields: the first instance in the app domain fills them, and every later request
@@ -292,15 +293,14 @@ Namespace ASP
             Dim schemeCodeHidden2 As Global.System.Web.UI.HtmlControls.HtmlInputHidden
             Dim labelValidFromCell, validFromCell, labelValidToCell As Global.System.Web.UI.HtmlControls.HtmlTableCell
             Dim __parser As Global.System.Web.UI.IParserAccessor = __ctrl
-            ' The offset/length pairs run end to end through the resource: 0+655=655, 655+340=995,
-            ' 995+366=1361, 1361+361=1722, 1722+1080=2802, 2802+472=3274, 3274+469=3743,
-            ' 3743+371=4114. They are valid only for the exact markup they came from.
-            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 655, True))
+            ' The resource is the bytes of OP/PatientSchemeChange.aspx: each offset/length pair is
+            ' where that static text stands in the markup, and is valid only for that exact markup.
+            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3567, 360, True))
             ' The fields for controls in this template, such as txtPatient, are set only when
             ' UpdatePanel1 instantiates the template. Until then they are Nothing.
             patientInput = Me.__BuildControltxtPatient()
             __parser.AddParsedSubObject(patientInput)
-            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(655, 340, True))
+            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3997, 316, True))
             schemeDiv = Me.__BuildControldivScheme()
             __parser.AddParsedSubObject(schemeDiv)
             __parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl(vbCrLf & "                                                    "))
@@ -311,13 +311,13 @@ Namespace ASP
             ' server sets on an async postback reach the browser.
             visitNoHidden = Me.__BuildControlhdnVisitNo()
             __parser.AddParsedSubObject(visitNoHidden)
-            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(995, 366, True))
+            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4697, 271, True))
             schemeInput = Me.__BuildControltxtScheme()
             __parser.AddParsedSubObject(schemeInput)
             __parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl(vbCrLf & "                                             "))
             schemeCodeHidden2 = Me.__BuildControlhdnschemecode()
             __parser.AddParsedSubObject(schemeCodeHidden2)
-            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(1361, 361, True))
+            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5159, 132, True))
             labelValidFromCell = Me.__BuildControltdLabelValidFrom()
             __parser.AddParsedSubObject(labelValidFromCell)
             __parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl(vbCrLf & "                                              "))
@@ -329,16 +329,16 @@ Namespace ASP
             __parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl(vbCrLf & "                                              "))
             validToCell = Me.__BuildControltdValidTo()
             __parser.AddParsedSubObject(validToCell)
-            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(1722, 1080, True))
+            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6290, 458, True))
             patNameLabel = Me.__BuildControllblPatName()
             __parser.AddParsedSubObject(patNameLabel)
-            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(2802, 472, True))
+            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6837, 133, True))
             addressLabel = Me.__BuildControllblAddress()
             __parser.AddParsedSubObject(addressLabel)
-            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3274, 469, True))
+            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7059, 132, True))
             mobileLabel = Me.__BuildControllblMobile()
             __parser.AddParsedSubObject(mobileLabel)
-            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3743, 371, True))
+            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7280, 111, True))
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCode()>
@@ -438,12 +438,12 @@ Namespace ASP
             __parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl(vbCrLf & "                "))
             modeHidden = Me.__BuildControlhidMode()
             __parser.AddParsedSubObject(modeHidden)
-            ' The resource offsets continue from 4114: 4114+695=4809, 4809+357=5166. Rendering
-            ' then reads 5166+9213=14379 and 14379+6547=20926.
-            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4114, 695, True))
+            ' As in the template, the offsets are where these texts stand in the markup; so are
+            ' those of the head that rendering reads.
+            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3482, 9, True))
             updatePanel = Me.__BuildControlUpdatePanel1()
             __parser.AddParsedSubObject(updatePanel)
-            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4809, 357, True))
+            __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7564, 112, True))
             addSchemeButton = Me.__BuildControlbtnAddScheme()
             __parser.AddParsedSubObject(addSchemeButton)
             __parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl(vbCrLf & "                   "))
@@ -474,7 +474,7 @@ Namespace ASP
         ''' twice inside the head script, then the form, then the closing tags.
         ''' </summary>
         Private Sub __Render__control1(ByVal __w As Global.System.Web.UI.HtmlTextWriter, ByVal parameterContainer As Global.System.Web.UI.Control)
-            Me.WriteUTF8ResourceString(__w, 5166, 9213, True)
+            Me.WriteUTF8ResourceString(__w, 119, 628, True)
             ' Writing Nothing produces no output, so this call alone does not fail when HoCode is
             ' absent. The value is written as is inside a single-quoted JavaScript string.
             __w.Write(Session("HoCode"))
@@ -482,7 +482,7 @@ Namespace ASP
             ' Requires Session("HoCode") to be set. If it is Nothing, ToString throws
             ' NullReferenceException and the page does not render.
             __w.Write(Session("HoCode").ToString())
-            Me.WriteUTF8ResourceString(__w, 14379, 6547, True)
+            Me.WriteUTF8ResourceString(__w, 866, 1980, True)
             ' Controls(0) is the form added in __BuildControlTree. Adding any parsed child before
             ' it would change what renders here.
             parameterContainer.Controls(0).RenderControl(__w)

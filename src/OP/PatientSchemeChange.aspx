@@ -21,6 +21,46 @@
             }
         });
 
+        // Shows an Info, Warning or Error text in divMessage.
+        function ShowError(kind, text) {
+            $(function () {
+                $('#divMessage').text(text).show();
+            });
+        }
+
+        // Looks the entered patient up among today's visits and fills the screen with what comes back.
+        function GetPatientDetails() {
+            var now = new Date();
+            var visitdate = now.getFullYear() + '-' + ('0' + (now.getMonth() + 1)).slice(-2) + '-' + ('0' + now.getDate()).slice(-2);
+            $.ajax({
+                type: 'POST',
+                url: 'PatientSchemeChange.aspx/GetPatientDetails',
+                contentType: 'application/json; charset=utf-8',
+                dataType: 'json',
+                data: JSON.stringify({ paramData: { patno: $.trim($('#txtPatient').val()), visitdate: visitdate, hocode: HCode } }),
+                success: function (response) {
+                    var d = response.d;
+                    if (d.message) {
+                        ShowError('Warning', d.message);
+                        return;
+                    }
+                    $('#txtPatient').val(d.patientNo);
+                    $('#lblPatName').text(d.PatientName);
+                    $('#lblAddress').text(d.Address);
+                    $('#lblMobile').text(d.Mobile);
+                    $('#divScheme').text(d.Scheme);
+                    $('#hidSchemeCode').val(d.SchemeCode);
+                    $('#hdnVisitNo').val(d.VisitNo);
+                    $('#txtvalidFrom').val(d.ValidFrom || '');
+                    $('#txtValidTo').val(d.ValidTo || '');
+                }
+            });
+        }
+
+        $(document).on('change', '#txtPatient', GetPatientDetails);
+        $(document).on('change', '#txtScheme', function () { $('#hdnschemecode').val($.trim($(this).val())); });
+        $(document).on('click', '#btnClose', function () { window.close(); });
+
     </script>
 </head>
 <body>
