@@ -33,9 +33,9 @@ Namespace Cylaza.Mediware.CAS.Domain
         Friend Function RunInTransaction(ByVal ParamArray statements() As NpgsqlCommand) As Boolean
             Try
                 Using connection As NpgsqlConnection = Open(), transaction As NpgsqlTransaction = connection.BeginTransaction()
-                    For Each statement As NpgsqlCommand In statements
-                        statement.Connection = connection
-                        statement.ExecuteNonQuery()
+                    For Each command As NpgsqlCommand In statements
+                        command.Connection = connection
+                        command.ExecuteNonQuery()
                     Next
                     transaction.Commit()
                 End Using
