@@ -207,6 +207,7 @@ Public Class PatientSchemeChange
 
         Catch ex As Exception
             genFunction.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            genFunction.RunScript(Me, "ShowError('Error','Failed to change scheme');", False)
         End Try
     End Sub
     Public Sub ClearData()
@@ -260,6 +261,7 @@ Public Class PatientSchemeChange
 
         Catch ex As Exception
             genFunction.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            genFunction.RunScript(Me, "ShowError('Error','Failed to change scheme');", False)
         End Try
     End Sub
 

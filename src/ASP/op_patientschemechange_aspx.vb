@@ -475,13 +475,12 @@ Namespace ASP
         ''' </summary>
         Private Sub __Render__control1(ByVal __w As Global.System.Web.UI.HtmlTextWriter, ByVal parameterContainer As Global.System.Web.UI.Control)
             Me.WriteUTF8ResourceString(__w, 119, 628, True)
-            ' Writing Nothing produces no output, so this call alone does not fail when HoCode is
-            ' absent. The value is written as is inside a single-quoted JavaScript string.
+            ' Writing Nothing produces no output, so this call does not fail when HoCode is absent.
+            ' The value is written as is inside a single-quoted JavaScript string.
             __w.Write(Session("HoCode"))
             __w.Write(".toString()'.length > 0) {" & vbCrLf & "                            HCode = '")
-            ' Requires Session("HoCode") to be set. If it is Nothing, ToString throws
-            ' NullReferenceException and the page does not render.
-            __w.Write(Session("HoCode").ToString())
+            ' Convert.ToString gives "" when HoCode is absent, so the page still renders.
+            __w.Write(Convert.ToString(Session("HoCode")))
             Me.WriteUTF8ResourceString(__w, 866, 1980, True)
             ' Controls(0) is the form added in __BuildControlTree. Adding any parsed child before
             ' it would change what renders here.
