@@ -123,21 +123,21 @@ Public Class PatientSchemeChange
             End If
             patientSchemeTable = patientBLL.GetPatientScheme(patientNumber, visitDate)
             If Not patientSchemeTable Is Nothing AndAlso patientSchemeTable.Rows.Count > 0 Then
-                Dim patitentDataRow As DataRow = patientSchemeTable.Rows(0)
+                Dim patientDataRow As DataRow = patientSchemeTable.Rows(0)
 
                 _returnData.Add("patientNo", patientNumber)
                 _returnData.Add("message", "")
-                _returnData.Add("PatientName", patitentDataRow("PTC_PTNAME").ToString())
-                _returnData.Add("Address", patitentDataRow("ADDRESS").ToString())
-                _returnData.Add("Mobile", patitentDataRow("PTC_MOBILE").ToString())
-                _returnData.Add("Scheme", patitentDataRow("SCC_DESC").ToString())
-                _returnData.Add("SchemeCode", patitentDataRow("SC_CODE").ToString())
+                _returnData.Add("PatientName", patientDataRow("PTC_PTNAME").ToString())
+                _returnData.Add("Address", patientDataRow("ADDRESS").ToString())
+                _returnData.Add("Mobile", patientDataRow("PTC_MOBILE").ToString())
+                _returnData.Add("Scheme", patientDataRow("SCC_DESC").ToString())
+                _returnData.Add("SchemeCode", patientDataRow("SC_CODE").ToString())
 
                 For Each _patSchemeRow As DataRow In patientSchemeTable.Rows()
                     schemeVisit = IIf(schemeVisit.Length > 0, schemeVisit & ",", "") & _patSchemeRow("VSC_SLNO").ToString()
                 Next
                 _returnData.Add("VisitNo", schemeVisit)
-                patSchemeTable = patientBLL.GetPatientPayScheme(patientNumber, patitentDataRow("SC_CODE").ToString(), hocode)
+                patSchemeTable = patientBLL.GetPatientPayScheme(patientNumber, patientDataRow("SC_CODE").ToString(), hocode)
                 If Not patSchemeTable Is Nothing AndAlso patSchemeTable.Rows.Count > 0 Then
                     If Not IsDBNull(patSchemeTable.Rows(0)("Ptd_Validfrom")) Then
                         Dim _validfrom As String = genFunction.GetDateString(patSchemeTable.Rows(0)("Ptd_Validfrom"), "dd/MM/yyyy")
@@ -280,13 +280,13 @@ Public Class PatientSchemeChange
             End If
             patientSchemeTable = patientBLL.GetPatientScheme(patientNo, currentDate)
             If Not patientSchemeTable Is Nothing AndAlso patientSchemeTable.Rows.Count > 0 Then
-                Dim patitentDataRow As DataRow = patientSchemeTable.Rows(0)
-                lblPatName.InnerText = patitentDataRow("PTC_PTNAME").ToString()
-                lblAddress.InnerText = patitentDataRow("ADDRESS").ToString()
-                lblMobile.InnerText = patitentDataRow("PTC_MOBILE").ToString()
-                divScheme.InnerText = patitentDataRow("SCC_DESC").ToString()
-                hidSchemeCode.Value = patitentDataRow("SC_CODE").ToString()
-                If Not IsDBNull(patitentDataRow("SC_CODE")) Then
+                Dim patientDataRow As DataRow = patientSchemeTable.Rows(0)
+                lblPatName.InnerText = patientDataRow("PTC_PTNAME").ToString()
+                lblAddress.InnerText = patientDataRow("ADDRESS").ToString()
+                lblMobile.InnerText = patientDataRow("PTC_MOBILE").ToString()
+                divScheme.InnerText = patientDataRow("SCC_DESC").ToString()
+                hidSchemeCode.Value = patientDataRow("SC_CODE").ToString()
+                If Not IsDBNull(patientDataRow("SC_CODE")) Then
                     btnRemove.Disabled = False
                 Else
                     btnRemove.Disabled = True
