@@ -31,19 +31,14 @@ Public Class PatientSchemeChange
 
     Public Shared _decimalCount As Decimal = 2
     Dim _genFun As New GenFunction
-    Dim OPPettyCashBLL As New Cylaza.Mediware.CAS.Domain.OPPettyCashBLL
     Private _SettingsBLL As New Cylaza.Mediware.CAS.Domain.SettingsBLL
     Dim _HospSettingDto As New Cylaza.Mediware.CAS.Core.HospitalSettingsDto
-    Dim objGenFun As New GenFunction
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            objGenFun.CheckSession()
+            _genFun.CheckSession()
             If Not IsPostBack Then
                 _HospSettingDto = _SettingsBLL.GetHospitalSettings()
-                Dim HospitalDto As New Cylaza.Mediware.CAS.Core.HospitalDto
-                Dim HospitalBLL As New Cylaza.Mediware.CAS.Domain.HospitalBLL
-                Dim criteria As New Cylaza.Mediware.CAS.Core.Criteria
 
                 If Request("SetValidity") = "Y" Then
                     tdValidFrom.Visible = True
@@ -164,7 +159,6 @@ Public Class PatientSchemeChange
     Protected Sub btnAddScheme_ServerClick(sender As Object, e As EventArgs) Handles btnAddScheme.ServerClick
         Dim genFunction As New GenFunction
         Dim patientBLL As New Cylaza.Mediware.CAS.Domain.PatientBLL
-        Dim patientSchemeTable As New DataTable
         Dim patientSchemeDTO As New Cylaza.Mediware.CAS.Core.ChangePatientDTO
 
 
@@ -225,7 +219,6 @@ Public Class PatientSchemeChange
     Protected Sub btnRemove_ServerClick(sender As Object, e As EventArgs) Handles btnRemove.ServerClick
         Dim genFunction As New GenFunction
         Dim patientBLL As New Cylaza.Mediware.CAS.Domain.PatientBLL
-        Dim patientSchemeTable As New DataTable
         Dim patientSchemeDTO As New Cylaza.Mediware.CAS.Core.ChangePatientDTO
 
 
@@ -266,8 +259,6 @@ Public Class PatientSchemeChange
     End Sub
 
     Public Sub GetPatient(ByVal patientNo As String)
-
-        Dim _returnData As New Dictionary(Of String, String)
 
         Dim genFunction As New GenFunction
         Dim patientBLL As New Cylaza.Mediware.CAS.Domain.PatientBLL

@@ -18,10 +18,4 @@ Namespace Cylaza.Mediware.CAS.Core
         Public Property FMonth As Integer
     End Class
 
-    Public Class HospitalDto
-    End Class
-
-    Public Class Criteria
-    End Class
-
 End Namespace

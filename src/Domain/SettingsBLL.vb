@@ -35,7 +35,4 @@ Namespace Cylaza.Mediware.CAS.Domain
 
     End Class
 
-    Public Class HospitalBLL
-    End Class
-
 End Namespace
