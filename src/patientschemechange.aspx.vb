@@ -55,26 +55,23 @@ Public Class PatientSchemeChange
         Dim OPAdvanceBLL As New Cylaza.Mediware.CAS.Domain.OPAdvanceBLL
         Dim OPPettyCashBLL As New Cylaza.Mediware.CAS.Domain.OPPettyCashBLL
         Dim result As String
-        Dim tempresult As String
         Dim currentdate As DateTime
         Dim fmonth As Integer
-        tempresult = ""
+        result = ""
 
         Try
             currentdate = OPPettyCashBLL.GetDate
             fmonth = OPAdvanceBLL.GetHON_FMONTH()
 
             If fmonth = 1 Then
-                tempresult = currentdate.Year
+                result = currentdate.Year
             Else
-                If Convert.ToInt32(currentdate.Month) >= fmonth Then
-                    tempresult = currentdate.ToString("yy") + (Convert.ToInt64(currentdate.ToString("yy")) + 1).ToString()
+                If currentdate.Month >= fmonth Then
+                    result = currentdate.ToString("yy") + (Convert.ToInt64(currentdate.ToString("yy")) + 1).ToString()
                 Else
-                    tempresult = (Convert.ToInt64(currentdate.ToString("yy")) - 1).ToString() + currentdate.ToString("yy")
+                    result = (Convert.ToInt64(currentdate.ToString("yy")) - 1).ToString() + currentdate.ToString("yy")
                 End If
             End If
-
-            result = tempresult
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             result = Nothing
