@@ -290,7 +290,7 @@ Namespace ASP
             Dim patNameLabel, addressLabel, mobileLabel, schemeDiv As Global.System.Web.UI.HtmlControls.HtmlGenericControl
             Dim schemeCodeHidden, visitNoHidden As Global.System.Web.UI.HtmlControls.HtmlInputHidden
             Dim schemeInput As Global.System.Web.UI.HtmlControls.HtmlInputText
-            Dim schemeCodeHidden2 As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+            Dim newSchemeCodeHidden As Global.System.Web.UI.HtmlControls.HtmlInputHidden
             Dim labelValidFromCell, validFromCell, labelValidToCell As Global.System.Web.UI.HtmlControls.HtmlTableCell
             Dim __parser As Global.System.Web.UI.IParserAccessor = __ctrl
             ' The resource is the bytes of OP/PatientSchemeChange.aspx: each offset/length pair is
@@ -315,8 +315,8 @@ Namespace ASP
             schemeInput = Me.__BuildControltxtScheme()
             __parser.AddParsedSubObject(schemeInput)
             __parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl(vbCrLf & "                                             "))
-            schemeCodeHidden2 = Me.__BuildControlhdnschemecode()
-            __parser.AddParsedSubObject(schemeCodeHidden2)
+            newSchemeCodeHidden = Me.__BuildControlhdnschemecode()
+            __parser.AddParsedSubObject(newSchemeCodeHidden)
             __parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5159, 132, True))
             labelValidFromCell = Me.__BuildControltdLabelValidFrom()
             __parser.AddParsedSubObject(labelValidFromCell)
